@@ -1,0 +1,114 @@
+Imports System.Xml
+
+Namespace DlcListExport
+Module SettingsXml
+
+    ''' <summary>
+    ''' Builds a six-column table named Setting with one row per setting, each value in its own
+    ''' column and the rest blank, so each row carries a single setting.
+    ''' </summary>
+    Public Sub ExportSettings()
+        Dim dt As New DataTable("Setting")
+
+        dt.Columns.Add("DeleteOnExit")
+        dt.Columns.Add("SelDPItem Index")
+        dt.Columns.Add("Checked CpkList")
+        dt.Columns.Add("Folder Path")
+        dt.Columns.Add("DLC Version")
+        dt.Columns.Add("BIN Name")
+
+        ' The first row carries the delete-on-exit flag, stored as its Boolean text, which
+        ' ImportSettings turns back into a Boolean with CBool.
+        dt.Rows.Add({VisualBasicHost.ApplicationHost.WindowsHost.MainForm.CbkSave.Checked, "", "", "", "", ""})
+
+        dt.Rows.Add({"", "", "", VisualBasicHost.ApplicationHost.WindowsHost.MainForm.TxtFolder.Text, Nothing})
+        dt.Rows.Add({"", "", "", "", VisualBasicHost.ApplicationHost.WindowsHost.MainForm.DlcVersion.Text})
+        dt.Rows.Add({"", "", "", "", "", VisualBasicHost.ApplicationHost.WindowsHost.MainForm.BinName.Text})
+
+        dt.Rows.Add({"", "", "", "", "", VisualBasicHost.ApplicationHost.WindowsHost.MainForm.Size})
+        ' Writing the schema with the data lets ReadXml rebuild the same columns on import, and
+        ' the file at HlpXmlData is replaced on each export.
+        dt.WriteXml(PES2017_DpFileList_Generator_1._5.Utilitas.Helperes.HlpXmlData, XmlWriteMode.WriteSchema)
+        dt.Dispose()
+    End Sub
+
+    ''' <summary>
+    ''' Writes the same four setting rows as ExportSettings, then one row per listBoxDP entry, to
+    ''' the same file, so whichever export runs last decides what the file holds.
+    ''' </summary>
+    Public Sub ExportDpFileList()
+
+        Dim dt As New DataTable("Setting")
+
+        dt.Columns.Add("DeleteOnExit")
+        dt.Columns.Add("SelDPItem Index")
+        dt.Columns.Add("Checked CpkList")
+        dt.Columns.Add("Folder Path")
+        dt.Columns.Add("DLC Version")
+        dt.Columns.Add("BIN Name")
+
+        dt.Rows.Add({VisualBasicHost.ApplicationHost.WindowsHost.MainForm.CbkSave.Checked, "", "", "", "", ""})
+
+        dt.Rows.Add({"", "", "", VisualBasicHost.ApplicationHost.WindowsHost.MainForm.TxtFolder.Text, Nothing})
+        dt.Rows.Add({"", "", "", "", VisualBasicHost.ApplicationHost.WindowsHost.MainForm.DlcVersion.Text})
+        dt.Rows.Add({"", "", "", "", "", VisualBasicHost.ApplicationHost.WindowsHost.MainForm.BinName.Text})
+
+        ' Each entry's text goes in the SelDPItem Index column, which ImportSettings later matches
+        ' against CpkList items.
+        For Each it As Object In VisualBasicHost.ApplicationHost.WindowsHost.MainForm.listBoxDP.Items
+            dt.Rows.Add({Nothing, it.ToString, "Checked", Nothing, Nothing})
+        Next
+
+        dt.WriteXml(PES2017_DpFileList_Generator_1._5.Utilitas.Helperes.HlpXmlData, XmlWriteMode.WriteSchema)
+        dt.Dispose()
+    End Sub
+
+    Public Sub ImportSettings()
+
+        Dim dt As New DataTable("Setting")
+        dt.ReadXml(PES2017_DpFileList_Generator_1._5.Utilitas.Helperes.HlpXmlData)
+
+        ' Every row is tried, including the setting rows; a row's text is checked in CpkList only
+        ' when IndexOf finds an exact item match, so unmatched text is skipped.
+        For Each fr As DataRow In dt.Rows
+
+            Dim it As Integer = VisualBasicHost.ApplicationHost.WindowsHost.MainForm.CpkList.Items.IndexOf(DirectCast(fr("SelDPItem Index"), String))
+            If it > -1 Then
+                VisualBasicHost.ApplicationHost.WindowsHost.MainForm.CpkList.SetItemChecked(it, True)
+            End If
+        Next
+
+        Dim lDoc As New XmlDocument()
+        ' With no resolver, loading the file does not fetch external resources it references.
+        lDoc.XmlResolver = Nothing
+        lDoc.Load(PES2017_DpFileList_Generator_1._5.Utilitas.Helperes.HlpXmlData)
+
+        Dim sIN As String = lDoc.SelectSingleNode("/Setting/DLC Version").InnerText
+        ' The stored text is assigned as the selected item, so it shows only if DlcVersion already
+        ' holds a matching item.
+        VisualBasicHost.ApplicationHost.WindowsHost.MainForm.DlcVersion.SelectedItem = sIN
+
+        Dim bin As String = lDoc.SelectSingleNode("/Setting/BIN Name").InnerText
+        VisualBasicHost.ApplicationHost.WindowsHost.MainForm.BinName.Text = bin
+
+        Dim dbool As String = lDoc.SelectSingleNode("/Setting/DeleteOnExit").InnerText
+        VisualBasicHost.ApplicationHost.WindowsHost.MainForm.CbkSave.Checked = CBool(dbool)
+    End Sub
+
+    ''' <summary>
+    ''' Reads only the folder path, so the folder box can be restored separately from the other
+    ''' settings.
+    ''' </summary>
+    Public Sub ImportFolderPath()
+
+        Dim lDoc As New XmlDocument()
+        lDoc.XmlResolver = Nothing
+        lDoc.Load(PES2017_DpFileList_Generator_1._5.Utilitas.Helperes.HlpXmlData)
+
+        Dim lPath As String = lDoc.SelectSingleNode("/Setting/Folder Path").InnerText
+        VisualBasicHost.ApplicationHost.WindowsHost.MainForm.TxtFolder.Text = lPath
+
+    End Sub
+
+End Module
+End Namespace
