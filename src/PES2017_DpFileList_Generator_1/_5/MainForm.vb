@@ -413,6 +413,10 @@ Public Class MainForm
     ''' </summary>
     Dim prevPos As New Point
 
+    Private Sub listBoxDP_MouseDown(sender As Object, e As MouseEventArgs)
+        prevPos = e.Location
+    End Sub
+
     ''' <summary>
     ''' A drag starts only while the left button is down, prevPos is set, and the pointer has moved
     ''' more than 5 px on either axis. With prevPos (10,10), a pointer at (14,15) stays a click
