@@ -83,15 +83,17 @@ Module SettingsXml
         lDoc.XmlResolver = Nothing
         lDoc.Load(PES2017_DpFileList_Generator_1._5.Utilitas.Helperes.HlpXmlData)
 
-        Dim sIN As String = lDoc.SelectSingleNode("/Setting/DLC Version").InnerText
+        ' WriteXml writes each row as a Setting element under the root and a space in a column
+        ' name as _x0020_. The export puts the flag, folder, DLC version and name in rows 1 to 4.
+        Dim sIN As String = lDoc.SelectSingleNode("/*/Setting[3]/DLC_x0020_Version").InnerText
         ' The stored text is assigned as the selected item, so it shows only if DlcVersion already
         ' holds a matching item.
         VisualBasicHost.ApplicationHost.WindowsHost.MainForm.DlcVersion.SelectedItem = sIN
 
-        Dim bin As String = lDoc.SelectSingleNode("/Setting/BIN Name").InnerText
+        Dim bin As String = lDoc.SelectSingleNode("/*/Setting[4]/BIN_x0020_Name").InnerText
         VisualBasicHost.ApplicationHost.WindowsHost.MainForm.BinName.Text = bin
 
-        Dim dbool As String = lDoc.SelectSingleNode("/Setting/DeleteOnExit").InnerText
+        Dim dbool As String = lDoc.SelectSingleNode("/*/Setting[1]/DeleteOnExit").InnerText
         VisualBasicHost.ApplicationHost.WindowsHost.MainForm.CbkSave.Checked = CBool(dbool)
     End Sub
 
@@ -105,7 +107,7 @@ Module SettingsXml
         lDoc.XmlResolver = Nothing
         lDoc.Load(PES2017_DpFileList_Generator_1._5.Utilitas.Helperes.HlpXmlData)
 
-        Dim lPath As String = lDoc.SelectSingleNode("/Setting/Folder Path").InnerText
+        Dim lPath As String = lDoc.SelectSingleNode("/*/Setting[2]/Folder_x0020_Path").InnerText
         VisualBasicHost.ApplicationHost.WindowsHost.MainForm.TxtFolder.Text = lPath
 
     End Sub
