@@ -746,7 +746,7 @@ Public Class MainForm
 
     ''' <summary>
     ''' Overwrites bytes startPosition to endPosition in place, since File.OpenWrite does not
-    ''' truncate, taking them from insertData and calling Write(0) once the data runs out. Data
+    ''' truncate, taking them from insertData and writing a zero byte once the data runs out. Data
     ''' beyond the range is ignored. The Do...Loop While form writes at least once even if
     ''' endPosition is below startPosition. Example: range 48..95 with a 48-byte array writes record
     ''' 1 exactly.
@@ -760,7 +760,7 @@ Public Class MainForm
             If index <= insertData.Length - 1 Then
                 writer.Write(insertData(index))
             Else
-                writer.Write(0)
+                writer.Write(CByte(0))
             End If
             index += 1
             position += 1
@@ -853,7 +853,7 @@ Public Class MainForm
             If index <= chars.Length - 1 Then
                 writer.Write(chars(index))
             Else
-                writer.Write(0)
+                writer.Write(CByte(0))
             End If
             index += 1
             position += 1
