@@ -21,12 +21,10 @@ Namespace DevExpress.XtraEditors.Controls
         Solid
     End Enum
 
+    ''' <summary>The combo box draws its own drop-down button.</summary>
     Public Class EditorButton
         Public Sub New(kind As ButtonPredefines)
-            Me.Kind = kind
         End Sub
-
-        Public ReadOnly Property Kind As ButtonPredefines
     End Class
 
     ''' <summary>Raised once an item's check box has changed; State is the new state.</summary>

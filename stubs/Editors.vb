@@ -51,6 +51,20 @@ Namespace DevExpress.XtraEditors
             End Set
         End Property
 
+        ''' <summary>
+        ''' The WinForms button draws its caption only inside a 4-pixel margin, so a caption taller
+        ''' than that room is drawn here across the whole button.
+        ''' </summary>
+        Protected Overrides Sub OnPaint(e As PaintEventArgs)
+            MyBase.OnPaint(e)
+            If Font.Height > ClientSize.Height - 8 Then
+                Using format As New StringFormat(StringFormatFlags.NoWrap) With {.LineAlignment = StringAlignment.Center},
+                      brush As New SolidBrush(If(Enabled, ForeColor, SystemColors.GrayText))
+                    e.Graphics.DrawString(Text, Font, brush, ClientRectangle, format)
+                End Using
+            End If
+        End Sub
+
         Protected Overrides ReadOnly Property ShowFocusCues As Boolean
             Get
                 Return ShowFocusRectangle <> DefaultBoolean.False AndAlso MyBase.ShowFocusCues
