@@ -16,9 +16,9 @@ Namespace DevExpress.LookAndFeel
     End Class
 
     Public Class LookAndFeelSettings
-        ''' <summary>Setting a skin repaints the open windows, as a skin change does.</summary>
         Private skinValue As String
 
+        ''' <summary>Setting a skin repaints the open windows, as a skin change does.</summary>
         Public Property SkinName As String
             Get
                 Return skinValue
