@@ -18,7 +18,10 @@ Namespace DevExpress.LookAndFeel
     Public Class LookAndFeelSettings
         Private skinValue As String
 
-        ''' <summary>Setting a skin repaints the open windows, as a skin change does.</summary>
+        ''' <summary>
+        ''' Setting a skin repaints every control of the open windows, nested ones too, as a skin
+        ''' change does. Mono's Invalidate(True) reaches only a control's direct children.
+        ''' </summary>
         Public Property SkinName As String
             Get
                 Return skinValue
@@ -26,10 +29,17 @@ Namespace DevExpress.LookAndFeel
             Set(value As String)
                 skinValue = value
                 For Each openForm As Form In Application.OpenForms
-                    openForm.Invalidate(True)
+                    Repaint(openForm)
                 Next
             End Set
         End Property
+
+        Private Shared Sub Repaint(control As Control)
+            control.Invalidate()
+            For Each child As Control In control.Controls
+                Repaint(child)
+            Next
+        End Sub
     End Class
 
 End Namespace

@@ -79,11 +79,24 @@ Namespace AppTests
             Using run As New ProgramRun(Helperes.HlpDlc2, "plain.cpk")
                 Dim form = run.Open()
                 form.CpkList.SetItemChecked(0, True)
+                ' The switch opens as the registry holds it; each turn below must change it. The
+                ' lists sit inside SplitContainer1: a turn must repaint them on screen, not only
+                ' when DrawToBitmap asks.
+                form.SwTheme.IsOn = False
+                Dim painted As New HashSet(Of Object)
+                Dim turn = Sub(isOn As Boolean)
+                               Pump(100)
+                               painted.Clear()
+                               form.SwTheme.IsOn = isOn
+                               Assert.True(PumpUntil(Function() painted.Count = 2, 1000))
+                           End Sub
+                AddHandler form.CpkList.Paint, Sub(list, e) painted.Add(list)
+                AddHandler form.listBoxDP.Paint, Sub(list, e) painted.Add(list)
 
-                form.SwTheme.IsOn = True
+                turn(True)
                 Assert.True(RowHas(form.CpkList, 0, Color.Red))
                 Assert.False(RowHas(form.CpkList, 1, Color.Red))
-                form.SwTheme.IsOn = False
+                turn(False)
                 Assert.True(RowHas(form.CpkList, 0, Color.Firebrick))
                 Assert.True(RowHas(form.listBoxDP, 0, Color.Firebrick))
                 Assert.False(RowHas(form.CpkList, 1, Color.Firebrick))
