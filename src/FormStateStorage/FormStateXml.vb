@@ -635,12 +635,14 @@ Namespace FormStateStorage
                 node = nodes.SelectSingleNode(LookupTable.eFbRN9GG2l(472))
                 If Not node Is Nothing Then
                     ' Location follows the same rule: a missing X or Y keeps the form's current
-                    ' coordinate.
+                    ' coordinate. A Manual start position keeps Mono from centring the form again
+                    ' when it is shown, after Load.
                     Dim LocPos As Point = .Location
                     Dim lc As XmlNode = node.SelectSingleNode(LookupTable.eFbRN9GG2l(492))
                     If Not lc Is Nothing Then LocPos.X = CInt(lc.InnerText)
                     lc = node.SelectSingleNode(LookupTable.eFbRN9GG2l(498))
                     If Not lc Is Nothing Then LocPos.Y = CInt(lc.InnerText)
+                    .StartPosition = FormStartPosition.Manual
                     .Location = LocPos
                 End If
             End With

@@ -62,14 +62,17 @@ Namespace AppTests
             Using run As New ProgramRun("a.cpk")
                 Dim form = run.Open()
                 form.Size = form.MinimumSize + New Size(61, 37)
+                form.Location = New Point(60, 40)
                 form.SwTheme.IsOn = Not form.SwTheme.IsOn
                 Dim size = form.Size
+                Dim location = form.Location
                 Dim theme = form.SwTheme.IsOn
                 form.Close()
 
                 Dim again = run.Open()
                 Assert.NotSame(form, again)
                 Assert.Equal(size, again.Size)
+                Assert.Equal(location, again.Location)
                 Assert.Equal(theme, again.SwTheme.IsOn)
             End Using
         End Sub
