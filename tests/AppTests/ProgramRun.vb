@@ -18,6 +18,8 @@ Namespace AppTests
         Public ReadOnly Desktop As String
         Public ReadOnly SettingsFile As String
         Public ReadOnly Messages As New List(Of String)
+        ''' <summary>A message box is answered only once this is true.</summary>
+        Public AnswerWhen As Func(Of Boolean) = Function() True
         Private ReadOnly root As String = Path.Combine(Path.GetTempPath(), "AppTests-" & Guid.NewGuid().ToString("N"))
         Private ReadOnly startFolder As String = Directory.GetCurrentDirectory()
         Private WithEvents messageWatch As New System.Windows.Forms.Timer With {.Interval = 20, .Enabled = True}
@@ -57,7 +59,7 @@ Namespace AppTests
         Private Sub messageWatch_Tick(sender As Object, e As EventArgs) Handles messageWatch.Tick
             For Each box As Form In Application.OpenForms
                 Dim text = box.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
-                If text IsNot Nothing Then
+                If text IsNot Nothing AndAlso AnswerWhen() Then
                     Messages.Add(CStr(text.GetValue(box)))
                     box.DialogResult = DialogResult.Yes
                     Exit For

@@ -20,6 +20,28 @@ Namespace AppTests
         End Sub
 
         <Fact>
+        Public Sub YesToTheRunningGameEndsItAndTheWindowOpensWithThePacks()
+            Using run As New ProgramRun("a.cpk")
+                Dim game = Path.Combine(run.NewFolder("game"), "PES2017")
+                File.Copy("/bin/sleep", game)
+                Dim running = Process.Start(game, "60")
+                Try
+                    ' Listed with the game, this process ends while the question is open.
+                    Dim brief = Process.Start("/bin/sleep", "1")
+                    run.AnswerWhen = Function() brief.HasExited
+                    Dim form = run.Open()
+
+                    Assert.Equal({Msg.Constants.MsgPES2017Exists}, run.Messages)
+                    Assert.True(running.WaitForExit(5000))
+                    Assert.True(form.Visible)
+                    Assert.Equal({"a.cpk"}, Items(form.CpkList.Items))
+                Finally
+                    If Not running.HasExited Then running.Kill()
+                End Try
+            End Using
+        End Sub
+
+        <Fact>
         Public Sub TickingPacksFillsAndEmptiesTheListToWrite()
             Using run As New ProgramRun(Helperes.HlpDlc1, "aa.cpk", "bb.cpk")
                 Dim form = run.Open()

@@ -96,8 +96,9 @@ Public Class MainForm
         Text = Helperes.HlpReleaseDate
 
         ' Every process named PES2017 is handled separately, so with two such processes the
-        ' question is asked twice.
-        Dim procs = Process.GetProcesses()
+        ' question is asked twice. Only those are listed: under Mono a listed process reads its
+        ' name when asked, and one that ended while the question was open throws.
+        Dim procs = Process.GetProcessesByName("PES2017")
 
         For Each proc In procs
             If proc.ProcessName = "PES2017" Then
