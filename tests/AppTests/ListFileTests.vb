@@ -35,6 +35,22 @@ Namespace AppTests
         End Sub
 
         <Fact>
+        Public Sub APickedVersionKeepsItsBytesWhenAnEarlierDlcPackIsMissing()
+            Using run As New ProgramRun(Helperes.HlpDlc2, "aa.cpk")
+                Dim form = run.Open()
+                Tick(form, Helperes.HlpDlc2, "aa.cpk")
+                form.DlcVersion.SelectedItem = Helperes.HlpDlcV2
+                Pump(300)
+
+                Click(form.BtnGenerate)
+                Dim data = File.ReadAllBytes(form.txtdpfilelist.Text)
+                Assert.Equal(Bytes(&H64, 0, 0, 0, 2, 0, 0, 0, &H64, 0, 0, 0, &HD8, &H27, 0, 0), data.Take(16))
+                Assert.Equal(Hex(Strings.StringTable.StringValue14), data.Skip(48 + 8).Take(1))
+                Assert.Equal(Hex(Strings.StringTable.StringValue10), data.Skip(48 + 12).Take(2))
+            End Using
+        End Sub
+
+        <Fact>
         Public Sub GenerateShowsWhatIsMissingAndWritesNoFile()
             Using run As New ProgramRun()
                 Dim form = run.Open()

@@ -178,7 +178,7 @@ Public Class MainForm
 
             ' The combo always starts with HlpNODlc at index 0, followed only by the versions
             ' whose pack file exists, in V1 to V4 order. AutoSeekOffset_Tick and BtnGenerate_Click
-            ' branch on the index, not on the item text.
+            ' branch on the version the picked item names, not on its index.
             DlcVersion.Properties.Items.Add(Helperes.HlpNODlc)
             If File.Exists(TxtFolder.Text & Helperes.HlpSlash & Helperes.HlpDlc1) Then
                 DlcVersion.Properties.Items.Add(Helperes.HlpDlcV1)
@@ -438,39 +438,47 @@ Public Class MainForm
     ''' <summary>
     ''' The designer enables this timer, so it runs all the time. Besides refreshing the two counts,
     ''' it copies Strings.StringTable values into the hidden labels dlc1, dlc2, offs1 and offs2
-    ''' according to the DlcVersion index. DataChangerForEmulators and CollectDpFileList read these
-    ''' labels when the file is written. An index of -1 or above 4 leaves the last values in place.
+    ''' according to the DLC version picked. DataChangerForEmulators and CollectDpFileList read these
+    ''' labels when the file is written. With no version picked the last values stay in place.
     ''' </summary>
     Private Sub AutoSeekOffset_Tick(sender As Object, e As EventArgs) Handles AutoSeekOffset.Tick
         LblTotalCpk.Text = Helperes.HlpTotalCpks & CStr(CpkList.Items.Count)
         Lblcpkselect.Text = Helperes.HlpSelectedCpk & CStr(listBoxDP.Items.Count)
-        If DlcVersion.SelectedIndex = 0 Then
+        If SelectedDlcVersion() = 0 Then
             dlc1.Text = Strings.StringTable.StringValue6
             dlc2.Text = Strings.StringTable.StringValue7
             offs1.Text = Strings.StringTable.StringValue7
             offs2.Text = Strings.StringTable.StringValue7
-        ElseIf DlcVersion.SelectedIndex = 1 Then
+        ElseIf SelectedDlcVersion() = 1 Then
             dlc1.Text = Strings.StringTable.StringValue9
             dlc2.Text = Strings.StringTable.StringValue13
             offs1.Text = Strings.StringTable.StringValue13
             offs2.Text = Strings.StringTable.StringValue7
-        ElseIf DlcVersion.SelectedIndex = 2 Then
+        ElseIf SelectedDlcVersion() = 2 Then
             dlc1.Text = Strings.StringTable.StringValue10
             dlc2.Text = Strings.StringTable.StringValue14
             offs1.Text = Strings.StringTable.StringValue7
             offs2.Text = Strings.StringTable.StringValue7
-        ElseIf DlcVersion.SelectedIndex = 3 Then
+        ElseIf SelectedDlcVersion() = 3 Then
             dlc1.Text = Strings.StringTable.StringValue11
             dlc2.Text = Strings.StringTable.StringValue15
             offs1.Text = Strings.StringTable.StringValue7
             offs2.Text = Strings.StringTable.StringValue16
-        ElseIf DlcVersion.SelectedIndex = 4 Then
+        ElseIf SelectedDlcVersion() = 4 Then
             dlc1.Text = Strings.StringTable.StringValue12
             dlc2.Text = Strings.StringTable.StringValue17
             offs1.Text = Strings.StringTable.StringValue7
             offs2.Text = Strings.StringTable.StringValue7
         End If
     End Sub
+
+    ''' <summary>
+    ''' The picked DLC version as its place in HlpNODlc, HlpDlcV1 to HlpDlcV4, so DLC 2.0 gives 2
+    ''' even when the combo leaves out DLC 1.0 because its pack is missing; -1 with none picked.
+    ''' </summary>
+    Private Function SelectedDlcVersion() As Integer
+        Return Array.IndexOf({Helperes.HlpNODlc, Helperes.HlpDlcV1, Helperes.HlpDlcV2, Helperes.HlpDlcV3, Helperes.HlpDlcV4}, DlcVersion.SelectedItem)
+    End Function
 
     ''' <summary>
     ''' Handler for tmrnotif, which the designer enables. Each tick shows a placeholder for each
@@ -643,11 +651,11 @@ Public Class MainForm
                             writer.Close()
                             RewriteAllEmus()
 
-                            ' For DLC indexes 2 to 4, fixed bytes are written at fixed offsets
-                            ' after the records. Each higher index repeats the writes of the one
-                            ' below and adds more; indexes 0 and 1 keep the records as written.
+                            ' For DLC versions 2 to 4, fixed bytes are written at fixed offsets
+                            ' after the records. Each higher version repeats the writes of the one
+                            ' below and adds more; No DLC and version 1 keep the records as written.
                             ' FileMode.Open overwrites in place without truncating.
-                            If DlcVersion.SelectedIndex = 2 Then
+                            If SelectedDlcVersion() = 2 Then
 
                                 Dim fs As FileStream = New FileStream(txtdpfilelist.Text, FileMode.Open, FileAccess.Write)
                                 Dim bw As BinaryWriter = New BinaryWriter(fs)
@@ -663,7 +671,7 @@ Public Class MainForm
                                 fs.Close()
                                 bw.Close()
 
-                            ElseIf DlcVersion.SelectedIndex = 3 Then
+                            ElseIf SelectedDlcVersion() = 3 Then
                                 Dim fs As FileStream = New FileStream(txtdpfilelist.Text, FileMode.Open, FileAccess.Write)
                                 Dim bw As BinaryWriter = New BinaryWriter(fs)
 
@@ -685,7 +693,7 @@ Public Class MainForm
                                 fs.WriteByte(&H3C)
                                 fs.Close()
                                 bw.Close()
-                            ElseIf DlcVersion.SelectedIndex = 4 Then
+                            ElseIf SelectedDlcVersion() = 4 Then
 
                                 Dim fs As FileStream = New FileStream(txtdpfilelist.Text, FileMode.Open, FileAccess.Write)
                                 Dim bw As BinaryWriter = New BinaryWriter(fs)
