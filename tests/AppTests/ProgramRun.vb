@@ -8,8 +8,8 @@ Namespace AppTests
     ''' <summary>
     ''' Lays out what the program needs to start as a user starts it: the current folder holds the
     ''' program's &lt;ProductName&gt;.exe, and the Desktop folder, where the window first opens,
-    ''' holds the packs. Each message box the program shows meanwhile is answered Yes (or OK) and
-    ''' its text kept in Messages, read from Mono's message box window.
+    ''' holds the packs. Each message box the program shows meanwhile is answered as Answer says
+    ''' (Yes unless set) and its text kept in Messages, read from Mono's message box window.
     ''' </summary>
     Public NotInheritable Class ProgramRun
         Implements IDisposable
@@ -20,6 +20,8 @@ Namespace AppTests
         Public ReadOnly Messages As New List(Of String)
         ''' <summary>A message box is answered only once this is true.</summary>
         Public AnswerWhen As Func(Of Boolean) = Function() True
+        ''' <summary>The answer a message box gets, from its text.</summary>
+        Public Answer As Func(Of String, DialogResult) = Function(message) DialogResult.Yes
         Private ReadOnly root As String = Path.Combine(Path.GetTempPath(), "AppTests-" & Guid.NewGuid().ToString("N"))
         Private ReadOnly startFolder As String = Directory.GetCurrentDirectory()
         Private WithEvents messageWatch As New System.Windows.Forms.Timer With {.Interval = 20, .Enabled = True}
@@ -61,7 +63,7 @@ Namespace AppTests
                 Dim text = box.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
                 If text IsNot Nothing AndAlso AnswerWhen() Then
                     Messages.Add(CStr(text.GetValue(box)))
-                    box.DialogResult = DialogResult.Yes
+                    box.DialogResult = Answer(Messages.Last())
                     Exit For
                 End If
             Next

@@ -20,7 +20,7 @@ Namespace AppTests
         End Sub
 
         <Fact>
-        Public Sub YesToTheRunningGameEndsItAndTheWindowOpensWithThePacks()
+        Public Sub TheRunningGameIsEndedOnYesAndTheProgramClosesOnNo()
             Using run As New ProgramRun("a.cpk")
                 Dim game = Path.Combine(run.NewFolder("game"), "PES2017")
                 File.Copy("/bin/sleep", game)
@@ -35,6 +35,27 @@ Namespace AppTests
                     Assert.True(running.WaitForExit(5000))
                     Assert.True(form.Visible)
                     Assert.Equal({"a.cpk"}, Items(form.CpkList.Items))
+
+                    ' A game the user closed while the question was open: Yes opens the window.
+                    form.Close()
+                    run.Messages.Clear()
+                    Dim closed = Process.Start(game, "1")
+                    run.AnswerWhen = Function() closed.HasExited
+                    form = run.Open()
+                    Assert.Equal({Msg.Constants.MsgPES2017Exists}, run.Messages)
+                    Assert.Equal({"a.cpk"}, Items(form.CpkList.Items))
+
+                    ' No, then OK: the game runs on and the program closes before it reads the folder.
+                    form.Close()
+                    run.Messages.Clear()
+                    running = Process.Start(game, "60")
+                    run.AnswerWhen = Function() True
+                    run.Answer = Function(message) If(message = Msg.Constants.MsgPES2017Exists, DialogResult.No, DialogResult.OK)
+                    form = run.Open()
+                    Assert.Equal({Msg.Constants.MsgPES2017Exists, String.Format(Msg.Constants.MsgExit, "App")}, run.Messages)
+                    Assert.True(form.IsDisposed)
+                    Assert.Empty(form.CpkList.Items)
+                    Assert.False(running.HasExited)
                 Finally
                     If Not running.HasExited Then running.Kill()
                 End Try

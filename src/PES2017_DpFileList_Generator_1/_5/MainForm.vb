@@ -105,14 +105,17 @@ Public Class MainForm
                 Dim Dgr = DevExpress.XtraEditors.XtraMessageBox.Show(Msg.Constants.MsgPES2017Exists, Msg.Constants.MsgInformationTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Information)
                 Select Case Dgr
                     Case DialogResult.Yes
-                        ' Kill ends the process without asking it to close.
-                        proc.Kill()
+                        ' Kill ends the process without asking it to close. A game the user closed
+                        ' while the question was open has nothing left to end.
+                        If Not proc.HasExited Then proc.Kill()
                     Case DialogResult.No
                         Dim mRes = DevExpress.XtraEditors.XtraMessageBox.Show(String.Format(Msg.Constants.MsgExit, Application.ProductName), Msg.Constants.MsgInformationTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
                         Select Case mRes
                             Case DialogResult.OK
+                                ' Load stops here, so nothing runs on the disposed window.
                                 Me.Dispose()
                                 Application.Exit()
+                                Exit Sub
                         End Select
                 End Select
             End If
