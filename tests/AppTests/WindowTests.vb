@@ -97,6 +97,12 @@ Namespace AppTests
                 Raise(list, "OnDragDrop", New DragEventArgs(New DataObject(list), 1, drop.X, drop.Y, DragDropEffects.Move, DragDropEffects.Move))
 
                 Assert.Equal({before(0), before(2), before(3), before(1)}, Items(list.Items))
+
+                ' A press below the last row drags nothing.
+                press = list.GetItemRectangle(3).Location + New Size(5, list.ItemHeight + 3)
+                Raise(list, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, press.X, press.Y, 0))
+                Raise(list, "OnDragDrop", New DragEventArgs(New DataObject(list), 1, drop.X, drop.Y, DragDropEffects.Move, DragDropEffects.Move))
+                Assert.Equal({before(0), before(2), before(3), before(1)}, Items(list.Items))
             End Using
         End Sub
 

@@ -339,9 +339,11 @@ Public Class MainForm
     ''' Moves the pack under prevPos to the row under the drop point. Remove then Insert places it
     ''' at the target index of the shortened list: with A,B,C,D, dragging A onto C (index 2) gives
     ''' B,C,A,D. Dropping below the last row (NoMatches) moves it to the end. This order is what
-    ''' Generate writes.
+    ''' Generate writes. A drag pressed below the last row, or a drop onto an empty list, moves
+    ''' nothing.
     ''' </summary>
     Private Sub listBoxDP_DragDrop(sender As Object, e As DragEventArgs) Handles listBoxDP.DragDrop
+        If listBoxDP.IndexFromPoint(prevPos) = ListBox.NoMatches Then Exit Sub
         Dim objDragged As Object
         objDragged = listBoxDP.Items(listBoxDP.IndexFromPoint(prevPos))
         Dim indexTarget As Integer
