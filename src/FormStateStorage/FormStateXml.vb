@@ -436,11 +436,48 @@ Namespace FormStateStorage
             If Not levelTwo Then
 
                 If TypeOf ctrl Is CheckBox Then
+                    child = ExportCheckBox(parent, CType(ctrl, CheckBox))
                 ElseIf (TypeOf ctrl Is Form) Then
                     ' The parent is cast to XmlDocument, which holds at the top level, where
                     ' SaveFormToXml passes the document.
                     child = ExportForm(CType(parent, XmlDocument), _
                                                 CType(ctrl, Form))
+                ElseIf TypeOf ctrl Is CheckedListBox Then
+                    child = ExportCheckedListBox(parent, CType(ctrl, CheckedListBox))
+                ElseIf TypeOf ctrl Is ComboBox Then
+                    child = ExportComboBox(parent, CType(ctrl, ComboBox))
+                ElseIf TypeOf ctrl Is DataGrid Then
+                    child = ExportDataGrid(parent, CType(ctrl, DataGrid))
+                ElseIf TypeOf ctrl Is DateTimePicker Then
+                    child = ExportDateTimePicker(parent, CType(ctrl, DateTimePicker))
+                ElseIf TypeOf ctrl Is ListBox Then
+                    child = ExportListBox(parent, CType(ctrl, ListBox))
+                ElseIf TypeOf ctrl Is MaskedTextBox Then
+                    child = ExportMaskedTextBox(parent, CType(ctrl, MaskedTextBox))
+                ElseIf TypeOf ctrl Is MonthCalendar Then
+                    child = ExportMonthCalendar(parent, CType(ctrl, MonthCalendar))
+                ElseIf TypeOf ctrl Is PropertyGrid Then
+                    child = ExportPropertyGrid(parent, CType(ctrl, PropertyGrid))
+                ElseIf TypeOf ctrl Is RadioButton Then
+                    child = ExportRadioButton(parent, CType(ctrl, RadioButton))
+                ElseIf TypeOf ctrl Is RichTextBox Then
+                    child = ExportRichTextBox(parent, CType(ctrl, RichTextBox))
+                ElseIf TypeOf ctrl Is SplitContainer Then
+                    child = ExportSplitContainer(parent, CType(ctrl, SplitContainer))
+                ElseIf TypeOf ctrl Is TabControl Then
+                    child = ExportTabControl(parent, CType(ctrl, TabControl))
+                ElseIf TypeOf ctrl Is TextBox Then
+                    child = ExportTextBox(parent, CType(ctrl, TextBox))
+                ElseIf TypeOf ctrl Is TrackBar Then
+                    child = ExportTrackBar(parent, CType(ctrl, TrackBar))
+                ElseIf TypeOf ctrl Is UpDownBase Then
+                    child = ExportUpDownBase(parent, CType(ctrl, UpDownBase))
+                    ' Its text box and buttons are parts of it, not controls to save.
+                    ctrlLvl2 = False
+                ElseIf ctrl.Controls.Count > 0 Then
+                    ' Any other container, such as a split container's panel, keeps only its
+                    ' children, under the key that FindChildControl resolves.
+                    child = parent.OwnerDocument.CreateElement(GetControlKey(ctrl))
                 End If
             End If
 
@@ -755,6 +792,40 @@ Namespace FormStateStorage
                 If Not ctrl Is Nothing Then
                     If TypeOf ctrl Is Form Then
                         ImportForm(CType(ctrl, Form), layoutNode)
+                    ElseIf TypeOf ctrl Is CheckBox Then
+                        ImportCheckBox(CType(ctrl, CheckBox), layoutNode)
+                    ElseIf TypeOf ctrl Is CheckedListBox Then
+                        ImportCheckedListBox(CType(ctrl, CheckedListBox), layoutNode)
+                    ElseIf TypeOf ctrl Is ComboBox Then
+                        ImportComboBox(CType(ctrl, ComboBox), layoutNode)
+                    ElseIf TypeOf ctrl Is DataGrid Then
+                        ImportDataGrid(CType(ctrl, DataGrid), layoutNode)
+                    ElseIf TypeOf ctrl Is DataGridView Then
+                        ImportDataGridView(CType(ctrl, DataGridView), layoutNode)
+                    ElseIf TypeOf ctrl Is DateTimePicker Then
+                        ImportDateTimePicker(CType(ctrl, DateTimePicker), layoutNode)
+                    ElseIf TypeOf ctrl Is ListBox Then
+                        ImportListBox(CType(ctrl, ListBox), layoutNode)
+                    ElseIf TypeOf ctrl Is MaskedTextBox Then
+                        ImportMaskedTextBox(CType(ctrl, MaskedTextBox), layoutNode)
+                    ElseIf TypeOf ctrl Is MonthCalendar Then
+                        ImportMonthCalendar(CType(ctrl, MonthCalendar), layoutNode)
+                    ElseIf TypeOf ctrl Is PropertyGrid Then
+                        ImportPropertyGrid(CType(ctrl, PropertyGrid), layoutNode)
+                    ElseIf TypeOf ctrl Is RadioButton Then
+                        ImportRadioButton(CType(ctrl, RadioButton), layoutNode)
+                    ElseIf TypeOf ctrl Is RichTextBox Then
+                        ImportRichTextBox(CType(ctrl, RichTextBox), layoutNode)
+                    ElseIf TypeOf ctrl Is SplitContainer Then
+                        ImportSplitContainer(CType(ctrl, SplitContainer), layoutNode)
+                    ElseIf TypeOf ctrl Is TabControl Then
+                        ImportTabControl(CType(ctrl, TabControl), layoutNode)
+                    ElseIf TypeOf ctrl Is TextBox Then
+                        ImportTextBox(CType(ctrl, TextBox), layoutNode)
+                    ElseIf TypeOf ctrl Is TrackBar Then
+                        ImportTrackBar(CType(ctrl, TrackBar), layoutNode)
+                    ElseIf TypeOf ctrl Is UpDownBase Then
+                        ImportUpDownBase(CType(ctrl, UpDownBase), layoutNode)
                     End If
 
                     ' Only the entry 654 container written by ExportControl is walked. A node

@@ -34,6 +34,8 @@ Namespace AppTests
             File.Copy(program.Location, Path.Combine(ProgramFolder, program.GetCustomAttribute(Of AssemblyProductAttribute)().Product & ".exe"))
             Directory.SetCurrentDirectory(ProgramFolder)
             UseDesktop(Desktop)
+            ' No layout saved yet, as on a first start.
+            Global.My.MySettings.Default.SizeChanged = ""
         End Sub
 
         Public Function NewFolder(name As String, ParamArray packs As String()) As String

@@ -113,6 +113,9 @@ Namespace AppTests
                 form.Size = form.MinimumSize + New Size(61, 37)
                 form.Location = New Point(60, 40)
                 form.SwTheme.IsOn = Not form.SwTheme.IsOn
+                ' With no settings file, the boxes come back from the layout too.
+                form.BinName.Text = "Mine"
+                form.CbkSave.Checked = True
                 Dim size = form.Size
                 Dim location = form.Location
                 Dim theme = form.SwTheme.IsOn
@@ -123,6 +126,8 @@ Namespace AppTests
                 Assert.Equal(size, again.Size)
                 Assert.Equal(location, again.Location)
                 Assert.Equal(theme, again.SwTheme.IsOn)
+                Assert.Equal("Mine", again.BinName.Text)
+                Assert.True(again.CbkSave.Checked)
             End Using
         End Sub
 
