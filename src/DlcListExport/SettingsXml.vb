@@ -33,8 +33,9 @@ Module SettingsXml
     End Sub
 
     ''' <summary>
-    ''' Writes the same four setting rows as ExportSettings, then one row per listBoxDP entry, to
-    ''' the same file, so whichever export runs last decides what the file holds.
+    ''' Writes the four setting rows that ExportSettings starts with (not its window size row), then
+    ''' one row per listBoxDP entry, to the same file, so whichever export runs last decides what
+    ''' the file holds.
     ''' </summary>
     Public Sub ExportDpFileList()
 

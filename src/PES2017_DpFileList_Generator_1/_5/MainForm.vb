@@ -1010,7 +1010,8 @@ Public Class MainForm
     ''' <summary>
     ''' All lines are collected and the reader closed before the first record is written, because
     ''' the records overwrite the same file the lines came from. Each record gets its row index and
-    ''' the total row count.
+    ''' the total row count, and the file is then cut after the last record, so no text that ran
+    ''' longer than the records is left behind.
     ''' </summary>
     Private Sub RewriteAllEmus()
 
@@ -1025,6 +1026,9 @@ Public Class MainForm
             startAt += 48
             line += 1
         Next
+        Using output As FileStream = File.OpenWrite(emu)
+            output.SetLength(startAt)
+        End Using
 
     End Sub
 
