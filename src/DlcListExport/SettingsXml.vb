@@ -19,13 +19,13 @@ Module SettingsXml
 
         ' The first row carries the delete-on-exit flag, stored as its Boolean text, which
         ' ImportSettings turns back into a Boolean with CBool.
-        dt.Rows.Add({VisualBasicHost.ApplicationHost.WindowsHost.MainForm.CbkSave.Checked, "", "", "", "", ""})
+        dt.Rows.Add({My.Forms.MainForm.CbkSave.Checked, "", "", "", "", ""})
 
-        dt.Rows.Add({"", "", "", VisualBasicHost.ApplicationHost.WindowsHost.MainForm.TxtFolder.Text, Nothing})
-        dt.Rows.Add({"", "", "", "", VisualBasicHost.ApplicationHost.WindowsHost.MainForm.DlcVersion.Text})
-        dt.Rows.Add({"", "", "", "", "", VisualBasicHost.ApplicationHost.WindowsHost.MainForm.BinName.Text})
+        dt.Rows.Add({"", "", "", My.Forms.MainForm.TxtFolder.Text, Nothing})
+        dt.Rows.Add({"", "", "", "", My.Forms.MainForm.DlcVersion.Text})
+        dt.Rows.Add({"", "", "", "", "", My.Forms.MainForm.BinName.Text})
 
-        dt.Rows.Add({"", "", "", "", "", VisualBasicHost.ApplicationHost.WindowsHost.MainForm.Size})
+        dt.Rows.Add({"", "", "", "", "", My.Forms.MainForm.Size})
         ' Writing the schema with the data lets ReadXml rebuild the same columns on import, and
         ' the file at HlpXmlData is replaced on each export.
         dt.WriteXml(PES2017_DpFileList_Generator_1._5.Utilitas.Helperes.HlpXmlData, XmlWriteMode.WriteSchema)
@@ -48,15 +48,15 @@ Module SettingsXml
         dt.Columns.Add("DLC Version")
         dt.Columns.Add("BIN Name")
 
-        dt.Rows.Add({VisualBasicHost.ApplicationHost.WindowsHost.MainForm.CbkSave.Checked, "", "", "", "", ""})
+        dt.Rows.Add({My.Forms.MainForm.CbkSave.Checked, "", "", "", "", ""})
 
-        dt.Rows.Add({"", "", "", VisualBasicHost.ApplicationHost.WindowsHost.MainForm.TxtFolder.Text, Nothing})
-        dt.Rows.Add({"", "", "", "", VisualBasicHost.ApplicationHost.WindowsHost.MainForm.DlcVersion.Text})
-        dt.Rows.Add({"", "", "", "", "", VisualBasicHost.ApplicationHost.WindowsHost.MainForm.BinName.Text})
+        dt.Rows.Add({"", "", "", My.Forms.MainForm.TxtFolder.Text, Nothing})
+        dt.Rows.Add({"", "", "", "", My.Forms.MainForm.DlcVersion.Text})
+        dt.Rows.Add({"", "", "", "", "", My.Forms.MainForm.BinName.Text})
 
         ' Each entry's text goes in the SelDPItem Index column, which ImportSettings later matches
         ' against CpkList items.
-        For Each it As Object In VisualBasicHost.ApplicationHost.WindowsHost.MainForm.listBoxDP.Items
+        For Each it As Object In My.Forms.MainForm.listBoxDP.Items
             dt.Rows.Add({Nothing, it.ToString, "Checked", Nothing, Nothing})
         Next
 
@@ -73,9 +73,9 @@ Module SettingsXml
         ' when IndexOf finds an exact item match, so unmatched text is skipped.
         For Each fr As DataRow In dt.Rows
 
-            Dim it As Integer = VisualBasicHost.ApplicationHost.WindowsHost.MainForm.CpkList.Items.IndexOf(DirectCast(fr("SelDPItem Index"), String))
+            Dim it As Integer = My.Forms.MainForm.CpkList.Items.IndexOf(DirectCast(fr("SelDPItem Index"), String))
             If it > -1 Then
-                VisualBasicHost.ApplicationHost.WindowsHost.MainForm.CpkList.SetItemChecked(it, True)
+                My.Forms.MainForm.CpkList.SetItemChecked(it, True)
             End If
         Next
 
@@ -89,13 +89,13 @@ Module SettingsXml
         Dim sIN As String = lDoc.SelectSingleNode("/*/Setting[3]/DLC_x0020_Version").InnerText
         ' The stored text is assigned as the selected item, so it shows only if DlcVersion already
         ' holds a matching item.
-        VisualBasicHost.ApplicationHost.WindowsHost.MainForm.DlcVersion.SelectedItem = sIN
+        My.Forms.MainForm.DlcVersion.SelectedItem = sIN
 
         Dim bin As String = lDoc.SelectSingleNode("/*/Setting[4]/BIN_x0020_Name").InnerText
-        VisualBasicHost.ApplicationHost.WindowsHost.MainForm.BinName.Text = bin
+        My.Forms.MainForm.BinName.Text = bin
 
         Dim dbool As String = lDoc.SelectSingleNode("/*/Setting[1]/DeleteOnExit").InnerText
-        VisualBasicHost.ApplicationHost.WindowsHost.MainForm.CbkSave.Checked = CBool(dbool)
+        My.Forms.MainForm.CbkSave.Checked = CBool(dbool)
     End Sub
 
     ''' <summary>
@@ -109,7 +109,7 @@ Module SettingsXml
         lDoc.Load(PES2017_DpFileList_Generator_1._5.Utilitas.Helperes.HlpXmlData)
 
         Dim lPath As String = lDoc.SelectSingleNode("/*/Setting[2]/Folder_x0020_Path").InnerText
-        VisualBasicHost.ApplicationHost.WindowsHost.MainForm.TxtFolder.Text = lPath
+        My.Forms.MainForm.TxtFolder.Text = lPath
 
     End Sub
 

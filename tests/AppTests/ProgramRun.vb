@@ -54,7 +54,7 @@ Namespace AppTests
 
         ''' <summary>Opens the window the program runs: the default instance from My.Forms.</summary>
         Public Function Open() As MainForm
-            Dim form = VisualBasicHost.ApplicationHost.WindowsHost.MainForm
+            Dim form = Global.My.Forms.MainForm
             form.Show()
             Pump(300)
             Return form
