@@ -19,7 +19,7 @@ Public Class MainForm
     ''' <summary>
     ''' Runs once, before the first MainForm is built. Form skinning and the bonus skin set are
     ''' therefore enabled before InitializeComponent applies DefaultLookAndFeel1 and before
-    ''' SwTheme_ToggledChanged assigns skin names at run time.
+    ''' SwTheme_Toggled assigns skin names at run time.
     ''' </summary>
     Shared Sub New()
         DevExpress.Skins.SkinManager.EnableFormSkins()
@@ -327,10 +327,9 @@ Public Class MainForm
     End Sub
 
     ''' <summary>
-    ''' Despite its name, handles clicks on listBoxDP. It clears CpkList's selection so only one
-    ''' list shows a highlight.
+    ''' Clears CpkList's selection so only one list shows a highlight.
     ''' </summary>
-    Private Sub LbcEmu_Click(sender As Object, e As EventArgs) Handles listBoxDP.Click
+    Private Sub listBoxDP_Click(sender As Object, e As EventArgs) Handles listBoxDP.Click
         My.Computer.Audio.Play(Resources2.LocalizedResources.OpenStreamB(), AudioPlayMode.Background)
         CpkList.SelectedIndex = -1
     End Sub
@@ -490,7 +489,7 @@ Public Class MainForm
     ''' empty list, then recomputes the output path and the Generate caption from TxtFolder and
     ''' BinName.
     ''' </summary>
-    Private Sub TimeBtnChecked(sender As Object, e As EventArgs) Handles tmrnotif.Tick
+    Private Sub tmrnotif_Tick(sender As Object, e As EventArgs) Handles tmrnotif.Tick
 
         If CpkList.Items.Count() = 0 Then
             txtnotif1.Visible = True
@@ -599,7 +598,7 @@ Public Class MainForm
     ''' stops its own timer, so each Start gives exactly one rebuild. Clearing first drops entries
     ''' from the previous folder.
     ''' </summary>
-    Private Sub TimerBtnRefreshing(sender As Object, e As EventArgs) Handles AutoDLCs.Tick
+    Private Sub AutoDLCs_Tick(sender As Object, e As EventArgs) Handles AutoDLCs.Tick
         DlcVersion.Properties.Items.Clear()
         DlcVersion.Properties.Items.Add(Helperes.HlpNODlc)
         If File.Exists(TxtFolder.Text & Helperes.HlpSlash & Helperes.HlpDlc1) Then
@@ -1034,7 +1033,7 @@ Public Class MainForm
 
     ''' <summary>
     ''' Like Choose Path, except the folder comes from the chosen file. Its name without extension
-    ''' becomes BinName, from which TimeBtnChecked rebuilds the output path.
+    ''' becomes BinName, from which tmrnotif_Tick rebuilds the output path.
     ''' </summary>
     Private Sub BtnChooseDpFile_Click(sender As Object, e As EventArgs) Handles BtnChooseDpFile.Click
         My.Computer.Audio.Play(Resources2.LocalizedResources.OpenStreamA(), AudioPlayMode.Background)
@@ -1089,7 +1088,7 @@ Public Class MainForm
     ''' reload runs after 100 ticks. It then hides the bar, reloads the folder, re-enables what
     ''' BtnReload disabled, restarts tmrnotif and starts TmrMyTitle.
     ''' </summary>
-    Private Sub PrgB_ProgressChanged(sender As Object, e As EventArgs) Handles TmrRefreshing.Tick
+    Private Sub TmrRefreshing_Tick(sender As Object, e As EventArgs) Handles TmrRefreshing.Tick
         MyPgr.Position += 1
         LblPercent.Text = String.Format("{0}%(5-100)", MyPgr.Position)
         If MyPgr.Position = 100 Then
@@ -1174,7 +1173,7 @@ Public Class MainForm
     ''' <summary>
     ''' Starts a timed reload. Settings are exported while the lists still hold their contents. The
     ''' top-level controls are then disabled and the lists and DLC combo cleared. tmrnotif is
-    ''' stopped, so the placeholders hidden above stay hidden during the wait. PrgB_ProgressChanged
+    ''' stopped, so the placeholders hidden above stay hidden during the wait. TmrRefreshing_Tick
     ''' completes the reload.
     ''' </summary>
     Private Sub BtnReload_Click(sender As Object, e As EventArgs) Handles BtnReload.Click
@@ -1214,7 +1213,7 @@ Public Class MainForm
     ''' On uses 'Office 2016 Black', the designer's default skin; off uses 'Dark Side'.
     ''' CpkList_DrawItem and listBoxDP_DrawItem pick colours by the same switch.
     ''' </summary>
-    Private Sub SwTheme_ToggledChanged(sender As Object, e As EventArgs) Handles SwTheme.Toggled
+    Private Sub SwTheme_Toggled(sender As Object, e As EventArgs) Handles SwTheme.Toggled
         If SwTheme.IsOn Then
             DefaultLookAndFeel1.LookAndFeel.SkinName = "Office 2016 Black"
         Else
