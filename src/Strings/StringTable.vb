@@ -1,7 +1,7 @@
 Namespace Strings
 
     ''' <summary>
-    ''' Pieces of the 48-byte list records that DataChangerForEmulators builds as hex text. The 16
+    ''' Pieces of the 48-byte list records that WriteRecord builds as hex text. The 16
     ''' header bytes before the pack name are: byte 0 offs1, bytes 4 to 7 the row count, byte 8
     ''' dlc2, byte 9 offs2 and bytes 12 and 13 dlc1; the rest is zero.
     ''' </summary>

@@ -7,14 +7,14 @@ Public Class MainForm
 
     ''' <summary>
     ''' Flag tested only by IsLineIncluded. When it equals 1, the pack name held in
-    ''' Helperes.HlpMeldaLia is left out of the records that RewriteAllEmus writes.
+    ''' Helperes.HlpMeldaLia is left out of the records that RewriteAsRecords writes.
     ''' </summary>
-    Dim sulChk As Integer
+    Dim skipMeldaLia As Integer
     ''' <summary>
     ''' Control set passed, together with the form itself, to FormStateXml.SaveFormToXml when the
     ''' form closes.
     ''' </summary>
-    Private comp As Control()
+    Private controlsNotToSave As Control()
 
     ''' <summary>
     ''' Runs once, before the first MainForm is built. Form skinning and the bonus skin set are
@@ -60,7 +60,7 @@ Public Class MainForm
     ''' them. MainForm_Load reads both back.
     ''' </summary>
     Private Sub MainForm_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
-        My.Settings.SizeChanged = FormStateStorage.FormStateXml.SaveFormToXml(Me, comp)
+        My.Settings.SizeChanged = FormStateStorage.FormStateXml.SaveFormToXml(Me, controlsNotToSave)
         My.Computer.Registry.CurrentUser.SetValue("SwTheme", SwTheme.IsOn)
         My.Settings.Save()
     End Sub
@@ -442,7 +442,7 @@ Public Class MainForm
     ''' <summary>
     ''' The designer enables this timer, so it runs all the time. Besides refreshing the two counts,
     ''' it copies Strings.StringTable values into the hidden labels dlc1, dlc2, offs1 and offs2
-    ''' according to the DLC version picked. DataChangerForEmulators and CollectDpFileList read these
+    ''' according to the DLC version picked. WriteRecord and CollectDpFileList read these
     ''' labels when the file is written. With no version picked the last values stay in place.
     ''' </summary>
     Private Sub AutoSeekOffset_Tick(sender As Object, e As EventArgs) Handles AutoSeekOffset.Tick
@@ -643,7 +643,7 @@ Public Class MainForm
                             End If
 
                             ' The file is first written as text, one listBoxDP name per line.
-                            ' RewriteAllEmus then reads those lines back and overwrites the file
+                            ' RewriteAsRecords then reads those lines back and overwrites the file
                             ' in place with 48-byte records.
                             Dim path As String = txtdpfilelist.Text
                             Dim writer As System.IO.StreamWriter
@@ -653,7 +653,7 @@ Public Class MainForm
                                 writer.WriteLine(cpk)
                             Next
                             writer.Close()
-                            RewriteAllEmus()
+                            RewriteAsRecords()
 
                             ' For DLC versions 2 to 4, fixed bytes are written at fixed offsets
                             ' after the records. Each higher version repeats the writes of the one
@@ -880,7 +880,7 @@ Public Class MainForm
     ''' StringTable prefix, a count, text(1), offs2, text(2), then the pack name in hex, padded to
     ''' 96 hex digits.
     ''' </summary>
-    Private Sub DataChangerForEmulators(fileName As String, linePos As Integer, numLines As Integer, text As String())
+    Private Sub WriteRecord(fileName As String, linePos As Integer, numLines As Integer, text As String())
         Dim startValue As Integer = (linePos * 48)
         Dim endValue As Integer = (startValue + 47)
         ' Rows from this one to the end: with 20 rows, row 2 gets 18.
@@ -946,10 +946,10 @@ Public Class MainForm
 
 
     ''' <summary>
-    ''' Keeps every line except HlpMeldaLia, which is dropped only when sulChk is 1.
+    ''' Keeps every line except HlpMeldaLia, which is dropped only when skipMeldaLia is 1.
     ''' </summary>
     Private Function IsLineIncluded(line As String) As Boolean
-        If line = Helperes.HlpMeldaLia AndAlso sulChk = 1 Then
+        If line = Helperes.HlpMeldaLia AndAlso skipMeldaLia = 1 Then
             Return False
         Else
             Return True
@@ -961,7 +961,7 @@ Public Class MainForm
     ''' Reads the output file named in txtdpfilelist back as text and turns each kept line into a
     ''' three-item record: name, dlc2.Text, dlc1.Text. The labels are read once before the loop, so
     ''' every row shares them. dlc2 goes to index 1 and dlc1 to index 2, the slots
-    ''' DataChangerForEmulators reads.
+    ''' WriteRecord reads.
     ''' </summary>
     Private Function CollectDpFileList() As List(Of String())
         Dim dpOutput = New List(Of String())()
@@ -1002,7 +1002,7 @@ Public Class MainForm
         Next
 
         file.Close()
-        RewriteAllEmus()
+        RewriteAsRecords()
     End Sub
 
 
@@ -1012,20 +1012,20 @@ Public Class MainForm
     ''' the total row count, and the file is then cut after the last record, so no text that ran
     ''' longer than the records is left behind.
     ''' </summary>
-    Private Sub RewriteAllEmus()
+    Private Sub RewriteAsRecords()
 
-        Dim emu As String = txtdpfilelist.Text
-        Dim rClearLines As List(Of String()) = CollectAllLines()
+        Dim listFile As String = txtdpfilelist.Text
+        Dim allLines As List(Of String()) = CollectAllLines()
 
         Dim line As Integer = 0
         Dim startAt As Integer = 0
 
-        For Each ds In rClearLines
-            DataChangerForEmulators(emu, line, rClearLines.Count, ds)
+        For Each ds In allLines
+            WriteRecord(listFile, line, allLines.Count, ds)
             startAt += 48
             line += 1
         Next
-        Using output As FileStream = File.OpenWrite(emu)
+        Using output As FileStream = File.OpenWrite(listFile)
             output.SetLength(startAt)
         End Using
 
