@@ -7,33 +7,33 @@ Namespace FormStateStorage
     Module FormStateXml
 
         ''' <summary>
-        ''' Moves initMode to the front of the separator-joined list devMode and removes its other
+        ''' Moves entry to the front of the separator-joined list recents and removes its other
         ''' copies. Both strings are wrapped in the LookupTable entry 190 separator so that only
-        ''' whole entries match. Example with separator S, list "aSbSc" and init "b": wrapped
+        ''' whole entries match. Example with separator S, list "aSbSc" and entry "b": wrapped
         ''' "SaSbScS" becomes "SaScS" after the replace, "SbSaScS" after prepending, and "bSaSc"
-        ''' after trimming. An empty initMode returns the list unchanged, and an empty list returns
-        ''' initMode alone.
+        ''' after trimming. An empty entry returns the list unchanged, and an empty list returns
+        ''' entry alone.
         ''' </summary>
-        Private Function AddRecentToList(ByVal devMode As String, ByVal initMode As String) As String
-            If initMode <> "" Then
-                If devMode <> "" Then
+        Private Function AddRecentToList(ByVal recents As String, ByVal entry As String) As String
+            If entry <> "" Then
+                If recents <> "" Then
 
-                    devMode = LookupTable.eFbRN9GG2l(190) & devMode & LookupTable.eFbRN9GG2l(190)
-                    initMode = LookupTable.eFbRN9GG2l(190) & initMode & LookupTable.eFbRN9GG2l(190)
-                    devMode = devMode.Replace(initMode, LookupTable.eFbRN9GG2l(190))
-                    ' Substring(1) drops the separator that now sits at both the end of initMode
-                    ' and the start of devMode. This and the trim below remove exactly one
+                    recents = LookupTable.eFbRN9GG2l(190) & recents & LookupTable.eFbRN9GG2l(190)
+                    entry = LookupTable.eFbRN9GG2l(190) & entry & LookupTable.eFbRN9GG2l(190)
+                    recents = recents.Replace(entry, LookupTable.eFbRN9GG2l(190))
+                    ' Substring(1) drops the separator that now sits at both the end of entry
+                    ' and the start of recents. This and the trim below remove exactly one
                     ' character, so they assume the entry 190 separator is a single character.
-                    devMode = initMode & devMode.Substring(1)
-                    devMode = devMode.Substring(1, devMode.Length - 2)
+                    recents = entry & recents.Substring(1)
+                    recents = recents.Substring(1, recents.Length - 2)
 
                 Else
 
-                    devMode = initMode
+                    recents = entry
 
                 End If
             End If
-            Return devMode
+            Return recents
         End Function
 
         ''' <summary>
@@ -232,12 +232,12 @@ Namespace FormStateStorage
 
         Private Function ExportDataGridView(ByVal parent As XmlNode, ByVal _
                                              dtGrid As DataGridView, ByVal _
-                                             ctrlLvl2 As Boolean) As XmlNode
+                                             excluded As Boolean) As XmlNode
 
             Dim child As XmlNode = parent.OwnerDocument.CreateElement(dtGrid.Name)
-            ' When ctrlLvl2 is True, the bound data is skipped and only column widths are written.
+            ' When excluded is True, the bound data is skipped and only column widths are written.
             ' ExportControl passes True for controls in the exclusion list.
-            If Not ctrlLvl2 Then
+            If Not excluded Then
                 If TypeOf dtGrid.DataSource Is DataSet Then
                     child.AppendChild(CreateTextNode(parent, LookupTable.eFbRN9GG2l(374), CType(dtGrid.DataSource, DataSet).GetXml))
                 End If
@@ -426,14 +426,14 @@ Namespace FormStateStorage
            ByVal ctrlsNotToSave As Control() _
            ) As XmlNode
 
-            Dim levelTwo As Boolean
+            Dim excluded As Boolean
             Dim child As XmlNode = Nothing
-            ' levelTwo is True when this control is in the exclusion list. It skips the type
+            ' excluded is True when this control is in the exclusion list. It skips the type
             ' dispatch below, but a DataGridView is still exported, without its data.
-            levelTwo = ContainsItem(ctrlsNotToSave, ctrl)
-            Dim ctrlLvl2 As Boolean = True
+            excluded = ContainsItem(ctrlsNotToSave, ctrl)
+            Dim walkChildren As Boolean = True
             'Get the control object
-            If Not levelTwo Then
+            If Not excluded Then
 
                 If TypeOf ctrl Is CheckBox Then
                     child = ExportCheckBox(parent, CType(ctrl, CheckBox))
@@ -473,7 +473,7 @@ Namespace FormStateStorage
                 ElseIf TypeOf ctrl Is UpDownBase Then
                     child = ExportUpDownBase(parent, CType(ctrl, UpDownBase))
                     ' Its text box and buttons are parts of it, not controls to save.
-                    ctrlLvl2 = False
+                    walkChildren = False
                 ElseIf ctrl.Controls.Count > 0 Then
                     ' Any other container, such as a split container's panel, keeps only its
                     ' children, under the key that FindChildControl resolves.
@@ -484,7 +484,7 @@ Namespace FormStateStorage
             If TypeOf ctrl Is DataGridView Then
 
                 child = ExportDataGridView(parent, _
-                                    CType(ctrl, DataGridView), levelTwo)
+                                    CType(ctrl, DataGridView), excluded)
 
             End If
 
@@ -492,7 +492,7 @@ Namespace FormStateStorage
             ' node has its entire subtree left out.
             If Not child Is Nothing Then
 
-                If ctrl.Controls.Count > 0 AndAlso ctrlLvl2 Then
+                If ctrl.Controls.Count > 0 AndAlso walkChildren Then
 
                     Dim controls As XmlNode
                     ' Children are grouped under the LookupTable entry 654 container, which
@@ -866,7 +866,6 @@ Namespace FormStateStorage
             End If
         End Sub
 
-        'Clear the layout of the form
         Public Sub ResetControlValues(ByVal ctrl As Control)
             ' Reapplies the values that import parked in Tag: checked indices, selected indices
             ' and combo text. Call it after RestoreFormFromXml.
@@ -950,8 +949,8 @@ Namespace FormStateStorage
             ' Tag holds the ToolStrip that AddToolStripMenuItems stored. The strip's visibility
             ' follows the item's check mark.
             With CType(sender, ToolStripMenuItem)
-                Dim toolStriP As ToolStrip = CType(.Tag, ToolStrip)
-                toolStriP.Visible = .Checked
+                Dim toolStrip As ToolStrip = CType(.Tag, ToolStrip)
+                toolStrip.Visible = .Checked
             End With
 #End Region
         End Sub
@@ -962,19 +961,19 @@ Namespace FormStateStorage
 #Region " Populate Items "
             ' The loop variable is typed ToolStrip, so every control in the panel must be a
             ' ToolStrip or the cast fails.
-            For Each toolStri As ToolStrip In clst.Controls
+            For Each toolStrip As ToolStrip In clst.Controls
                 ' The strip that owns this context menu gets no entry, so it cannot hide itself
                 ' through its own menu.
-                If Not (toolStri.ContextMenuStrip IsNot Nothing _
-                    AndAlso toolStri.ContextMenuStrip.Equals(menu)) Then
-                    Dim msi As New ToolStripMenuItem(toolStri.Text)
+                If Not (toolStrip.ContextMenuStrip IsNot Nothing _
+                    AndAlso toolStrip.ContextMenuStrip.Equals(menu)) Then
+                    Dim msi As New ToolStripMenuItem(toolStrip.Text)
                     'Ensure that the CheckOnClick property is  set
                     'to True or the menu will not be checkable.
-                    msi.Checked = toolStri.Visible
+                    msi.Checked = toolStrip.Visible
                     ' Checked is set before the handler is attached. Setting the initial state
                     ' therefore does not change the strip's visibility.
                     msi.CheckOnClick = True
-                    msi.Tag = toolStri
+                    msi.Tag = toolStrip
                     AddHandler msi.CheckedChanged, AddressOf ToolStripMenuItem_CheckedChanged
                     menu.Items.Add(msi)
                 End If
