@@ -129,7 +129,7 @@ Namespace FormStateStorage
         Private Function GetControlKey(ByVal ctl As Control) As String
             If TypeOf ctl Is SplitterPanel Then
                 Dim split As SplitContainer = CType(ctl.Parent, SplitContainer)
-                Return CStr(IIf(ctl.Equals(split.Panel1), LookupTable.eFbRN9GG2l(236), LookupTable.eFbRN9GG2l(246)))
+                Return If(ctl.Equals(split.Panel1), LookupTable.eFbRN9GG2l(236), LookupTable.eFbRN9GG2l(246))
             ElseIf (TypeOf ctl Is ToolStripContentPanel) OrElse (TypeOf ctl Is ToolStripPanel) Then
                 Dim index As Integer = ctl.Parent.Controls.IndexOf(ctl)
                 Return LookupTable.eFbRN9GG2l(256) & CStr(index)
@@ -150,7 +150,7 @@ Namespace FormStateStorage
 
                 ' Any name other than the Panel1 key resolves to Panel2, so an unrecognised key
                 ' still returns a panel.
-                Return CType(IIf(ctlName = LookupTable.eFbRN9GG2l(236), SplitC.Panel1, SplitC.Panel2), Control)
+                Return If(ctlName = LookupTable.eFbRN9GG2l(236), SplitC.Panel1, SplitC.Panel2)
             ElseIf TypeOf ctl Is ToolStripContainer Then
                 Dim toolstripcontainer As ToolStripContainer = CType(ctl, ToolStripContainer)
                 'key part - last letter of the Name - example: name "ToolStripPanel1", index 1

@@ -662,7 +662,6 @@ Public Class MainForm
                             If SelectedDlcVersion() = 2 Then
 
                                 Dim fs As FileStream = New FileStream(txtdpfilelist.Text, FileMode.Open, FileAccess.Write)
-                                Dim bw As BinaryWriter = New BinaryWriter(fs)
 
                                 fs.Position = 0
                                 fs.WriteByte(&H64)
@@ -673,11 +672,9 @@ Public Class MainForm
                                 fs.Position = 13
                                 fs.WriteByte(&H27)
                                 fs.Close()
-                                bw.Close()
 
                             ElseIf SelectedDlcVersion() = 3 Then
                                 Dim fs As FileStream = New FileStream(txtdpfilelist.Text, FileMode.Open, FileAccess.Write)
-                                Dim bw As BinaryWriter = New BinaryWriter(fs)
 
                                 fs.Position = 0
                                 fs.WriteByte(&H64)
@@ -696,11 +693,9 @@ Public Class MainForm
                                 fs.Position = 60
                                 fs.WriteByte(&H3C)
                                 fs.Close()
-                                bw.Close()
                             ElseIf SelectedDlcVersion() = 4 Then
 
                                 Dim fs As FileStream = New FileStream(txtdpfilelist.Text, FileMode.Open, FileAccess.Write)
-                                Dim bw As BinaryWriter = New BinaryWriter(fs)
 
                                 fs.Position = 0
                                 fs.WriteByte(&H64)
@@ -727,7 +722,6 @@ Public Class MainForm
                                 fs.Position = 109
                                 fs.WriteByte(&H28)
                                 fs.Close()
-                                bw.Close()
                             End If
                             DevExpress.XtraEditors.XtraMessageBox.Show(Msg.Constants.MsgGenerated & txtdpfilelist.Text & Msg.Constants.MsgSuccesfullyTitle,
                                                                       Msg.Constants.MsgSuccessTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -813,10 +807,8 @@ Public Class MainForm
     ''' position equals position, so with position 4 the new bytes follow the fourth byte.
     ''' </summary>
     Public Sub BinaryDataInsert(insertData As Byte(), position As Integer)
-        Dim count As Integer
         Dim input As Stream = File.OpenRead(txtdpfilelist.Text)
         Dim output As Stream = File.Create(txtdpfilelist.Text & Helperes.HlpSeekNew)
-        count = 0
         Using reader As New BinaryReader(input)
             Using writer As New BinaryWriter(output)
                 Dim length As Integer = CInt(reader.BaseStream.Length)
@@ -830,7 +822,6 @@ Public Class MainForm
                             writer.Write(insertData(i))
                         Next
                     End If
-                    count += 1
                 End While
             End Using
         End Using
