@@ -26,7 +26,7 @@ Namespace AppTests
                     Assert.Equal(Name(packs(row)), record.Skip(16))
                     Assert.Equal(Bytes(packs.Length - row, 0, 0, 0), record.Skip(4).Take(4))
                 Next
-                ' At DLC index 2 the first record gets fixed bytes over its header.
+                ' At DLC 2.0 the first record gets fixed bytes over its header.
                 Assert.Equal(Bytes(&H64, 0, 0, 0, 3, 0, 0, 0, &H64, 0, 0, 0, &HD8, &H27, 0, 0), data.Take(16))
                 ' The other records carry the version's dlc2 and dlc1 values.
                 Assert.Equal(Hex(Strings.StringTable.StringValue14), data.Skip(48 + 8).Take(1))
