@@ -73,9 +73,9 @@ Module SettingsXml
         ' when IndexOf finds an exact item match, so unmatched text is skipped.
         For Each fr As DataRow In dt.Rows
 
-            Dim it As Integer = My.Forms.MainForm.CpkList.Items.IndexOf(DirectCast(fr("SelDPItem Index"), String))
-            If it > -1 Then
-                My.Forms.MainForm.CpkList.SetItemChecked(it, True)
+            Dim index As Integer = My.Forms.MainForm.CpkList.Items.IndexOf(DirectCast(fr("SelDPItem Index"), String))
+            If index > -1 Then
+                My.Forms.MainForm.CpkList.SetItemChecked(index, True)
             End If
         Next
 
@@ -86,16 +86,16 @@ Module SettingsXml
 
         ' WriteXml writes each row as a Setting element under the root and a space in a column
         ' name as _x0020_. The export puts the flag, folder, DLC version and name in rows 1 to 4.
-        Dim sIN As String = lDoc.SelectSingleNode("/*/Setting[3]/DLC_x0020_Version").InnerText
+        Dim version As String = lDoc.SelectSingleNode("/*/Setting[3]/DLC_x0020_Version").InnerText
         ' The stored text is assigned as the selected item, so it shows only if DlcVersion already
         ' holds a matching item.
-        My.Forms.MainForm.DlcVersion.SelectedItem = sIN
+        My.Forms.MainForm.DlcVersion.SelectedItem = version
 
         Dim bin As String = lDoc.SelectSingleNode("/*/Setting[4]/BIN_x0020_Name").InnerText
         My.Forms.MainForm.BinName.Text = bin
 
-        Dim dbool As String = lDoc.SelectSingleNode("/*/Setting[1]/DeleteOnExit").InnerText
-        My.Forms.MainForm.CbkSave.Checked = CBool(dbool)
+        Dim deleteOnExit As String = lDoc.SelectSingleNode("/*/Setting[1]/DeleteOnExit").InnerText
+        My.Forms.MainForm.CbkSave.Checked = CBool(deleteOnExit)
     End Sub
 
     ''' <summary>
